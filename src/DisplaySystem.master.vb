@@ -350,10 +350,10 @@ Namespace ASP
             writer.Write(vbCrLf & "               " & vbCrLf & "                </div>" & vbCrLf & "                <div style=""display:none;"">" & vbCrLf & "                    ")
             parameterContainer.Controls(4).RenderControl(writer)
             Me.WriteUTF8ResourceString(writer, 2106, 490, True)
-            ' If UserRealName is blank or only spaces, UserName is shown instead. ProperCase
-            ' capitalises each word, so "CHARGE NURSE" or "charge nurse" both become "Charge
-            ' Nurse".
-            writer.Write(StrConv(CStr(IIf(Me.Session("UserRealName").ToString().Trim().Length > 0, Me.Session("UserRealName"), Me.Session("UserName"))), VbStrConv.ProperCase))
+            ' If UserRealName is missing, blank or only spaces, UserName is shown instead.
+            ' ProperCase capitalises each word, so "CHARGE NURSE" or "charge nurse" both become
+            ' "Charge Nurse". The name is HTML-encoded after that.
+            writer.Write(HttpUtility.HtmlEncode(StrConv(CStr(IIf(Convert.ToString(Me.Session("UserRealName")).Trim().Length > 0, Me.Session("UserRealName"), Me.Session("UserName"))), VbStrConv.ProperCase)))
             Me.WriteUTF8ResourceString(writer, 2596, 417, True)
             parameterContainer.Controls(5).RenderControl(writer)
             writer.Write(vbCrLf & "            ")

@@ -37,7 +37,17 @@ Public Class DisplayPageTests
     <Theory>
     <InlineData("cnurse", "CHARGE NURSE", "Charge Nurse")>
     <InlineData("CNURSE", "   ", "Cnurse")>
+    <InlineData("cnurse", "tom & jerry", "Tom &amp; Jerry")>
     Public Sub DisplayPageShowsTheUsersNameInProperCase(userName As String, userRealName As String, shown As String)
         Assert.Contains("<span>" & shown & "</span>", SignIn(userName, userRealName))
+    End Sub
+
+    <Fact>
+    Public Sub DisplayPageRendersWithNoNameInTheSession()
+        Using client As New HttpClient()
+            Dim response = client.GetAsync(Site & "TV/Default.aspx").Result
+            Assert.Equal(HttpStatusCode.OK, response.StatusCode)
+            Assert.Contains("<span></span>", response.Content.ReadAsStringAsync().Result)
+        End Using
     End Sub
 End Class
