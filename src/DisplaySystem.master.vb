@@ -192,9 +192,8 @@ Namespace ASP
             Dim ctrl As New HtmlHead("head")
             head1 = ctrl
             ctrl.ID = "head1"
-            Dim title As HtmlTitle = __BuildControltitName()
             Dim parser As IParserAccessor = ctrl
-            parser.AddParsedSubObject(title)
+            parser.AddParsedSubObject(__BuildControltitName())
             parser.AddParsedSubObject(__BuildControl__control2())
             parser.AddParsedSubObject(__BuildControl__control3())
             parser.AddParsedSubObject(__BuildControl__control4())
@@ -318,9 +317,8 @@ Namespace ASP
 
         <DebuggerNonUserCode>
         Private Sub __BuildControlTree(ctrl As tv_displaysystem_master)
-            Dim headControl As HtmlHead = __BuildControlhead1()
             Dim parser As IParserAccessor = ctrl
-            parser.AddParsedSubObject(headControl)
+            parser.AddParsedSubObject(__BuildControlhead1())
             parser.AddParsedSubObject(__BuildControlhead())
             parser.AddParsedSubObject(__BuildControlalert1())
             parser.AddParsedSubObject(__BuildControllblHospital())
